@@ -80,7 +80,7 @@ Public Class Form3
     End Sub
 
     Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
-        If Form1.HadithFocus < (Form1.totalHadith + 1) Then
+        If Form1.HadithFocus < Form1.totalHadith Then
             Form1.HadithFocus = Form1.HadithFocus + 1
             CallHadith()
 

@@ -16,6 +16,20 @@ Public Class FormsTests
         End Try
     End Sub
 
+    ' Clicks the button, closes the message box that it shows and gives back the box's caption.
+    Private Function MessageOf(button As Button) As String
+        Dim caption As String = Nothing
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(open) open.Modal)
+                                   If box IsNot Nothing Then caption = box.Text : box.Close()
+                               End Sub
+        timer.Start()
+        button.PerformClick()
+        timer.Dispose()
+        Return caption
+    End Function
+
     <Fact>
     Public Sub SearchListsTheHadithsThatHoldTheWord()
         Run(Sub()
@@ -26,6 +40,45 @@ Public Class FormsTests
                 main.TextBox1.Text = "الصلاة"
                 main.Button1.PerformClick()
                 Assert.Empty(main.ListBox1.Items)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HadithViewShowsTheChosenHadithStepsAndJumpsByKitab()
+        Run(Sub()
+                Dim main = MyProject.Forms.Form1
+                main.TextBox1.Text = "خيرا"
+                main.Button1.PerformClick()
+                main.ListBox1.SelectedIndex = 0
+                main.Button2.PerformClick()
+                Dim view = MyProject.Forms.Form3
+                Assert.True(view.Visible)
+                Assert.Equal("من يرد الله به خيرا يفقهه في الدين", view.TextBox1.Text)
+                Assert.Equal("Hadith ID 1 of كتاب العلم", view.Label2.Text)
+                view.Button2.PerformClick()
+                Assert.Equal("Hadith ID 2 of كتاب العلم", view.Label2.Text)
+                view.Button1.PerformClick()
+                Assert.Equal("4", main.HadithFocus)
+                view.ComboBox1.SelectedIndex = 3
+                Assert.Equal("6", main.HadithFocus)
+                Assert.Equal("Hadith ID 1 of كتاب الأدب", view.Label2.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HadithViewStopsWithAMessageAtBothEnds()
+        Run(Sub()
+                Dim main = MyProject.Forms.Form1
+                main.Button2.PerformClick()
+                Dim view = MyProject.Forms.Form3
+                Assert.Equal("Hadith ID 1 of كتاب الإيمان", view.Label2.Text)
+                Assert.Equal("Hadith View", MessageOf(view.Button1))
+                Assert.Equal("1", main.HadithFocus)
+                view.ComboBox1.SelectedIndex = 3
+                view.Button2.PerformClick()
+                Assert.Equal("Hadith View", MessageOf(view.Button2))
+                Assert.Equal("7", main.HadithFocus)
+                Assert.Equal("Hadith ID 2 of كتاب الأدب", view.Label2.Text)
             End Sub)
     End Sub
 End Class
