@@ -81,4 +81,14 @@ Public Class FormsTests
                 Assert.Equal("Hadith ID 2 of كتاب الأدب", view.Label2.Text)
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ArabicAssistantOpensAndItsPageHoldsTheFieldThatItReads()
+        Run(Sub()
+                MyProject.Forms.Form1.Button3.PerformClick()
+                Assert.True(MyProject.Forms.formOSArabic.Visible)
+            End Sub)
+        Dim page As String = IO.File.ReadAllText("arabic.html")
+        Assert.Contains("id=""OutText2""", page)
+    End Sub
 End Class
