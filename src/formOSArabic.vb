@@ -15,10 +15,9 @@ Public Class formOSArabic
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        Dim x As HtmlElement = WebBrowser1.Document.GetElementById("OutText2")
-        Dim y As String = x.GetAttribute("value")
+        Dim outText As HtmlElement = WebBrowser1.Document.GetElementById("OutText2")
         ' Copy the typed text into the main window first, so the search started below runs on it.
-        Form1.TextBox1.Text = y
+        Form1.TextBox1.Text = outText.GetAttribute("value")
         Me.Close()
         Form1.Button1.PerformClick()
 
