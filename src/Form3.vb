@@ -44,7 +44,7 @@ Public Class Form3
         While dr.Read()
             TextBox1.Text = dr("htext").ToString
 
-            Label2.Text = ("Hadith ID " & dr("hid").ToString) + (" of " + Form1.Kitabx(dr("bid")))
+            Label2.Text = "Hadith ID " & dr("hid").ToString & " of " & Form1.Kitabx(dr("bid"))
         End While
 
         myConnection.Close()
